@@ -17,8 +17,8 @@ Public Class initForm
     Dim configfile As String = Application.StartupPath + "\c.cfg"
     Dim servserlistfile As String = Application.StartupPath + "\win.dll"
     Dim vpnuproute As String = Application.StartupPath + "\vpnup.bat"
-    Dim apiurl As String = "http://serverlist.example:8888/api.php?serverlist=1"
-    Dim apiVPNURL As String = "https://api.example/api/api.php?VB=1&key=YOUR_API_KEY&action=listpubvpn"
+    Dim apiurl As String = ConfigurationManager.AppSettings("apiurl")
+    Dim apiVPNURL As String = ConfigurationManager.AppSettings("apiVPNURL")
     Dim apixmlfile As String = Application.StartupPath + "\meldanor.dll"
     Dim VpnName As String = "fenvivel_speedy"
     Dim isconncting = False
@@ -66,7 +66,7 @@ Public Class initForm
 
                 DstButton.Enabled = True
 
-                apiurl = "https://api.example/api/api.php?VB=1&key=YOUR_API_KEY&action=listserver"
+                apiurl = ConfigurationManager.AppSettings("listserver")
                 Dim ic = New Icon("favicon.ico")
                 NotifyIcon1.Icon = ic
                 If bwdetail.Text = "N/A" Then
@@ -285,6 +285,7 @@ Public Class initForm
                         basefiel.Flush()
                         basefiel.Close()
                         iswrite = 1
+                        xmlnote = webstring
                     Catch
                         xmlnote = "<?xml  version='1.0' encoding='utf-8'?><response><server> <ip>127.0.0.1</ip> <ID>...</ID><线路>载入失败，请重试.</线路><支持协议></支持协议> <延迟></延迟> </server></response>"
                     End Try
@@ -375,12 +376,12 @@ Public Class initForm
             Catch
             End Try
             Dim incrI = 0
-            For Each row As DataGridViewRow In serverList.Rows
+            For Each row As DataGridViewRow In serverList.Rows.Cast(Of DataGridViewRow).ToArray()
                 If Not row.IsNewRow Then
 
                     If (row.Cells(1).Value.ToString).Length < 2 Then
                         noteapp.Text = row.Cells(0).Value.ToString
-                        serverList.Rows.RemoveAt(incrI)
+                        serverList.Rows.Remove(row)
 
                     End If
                 End If
@@ -456,7 +457,7 @@ Public Class initForm
     End Sub
     Private Sub Dal_StateChanged(ByVal sender As Object, ByVal e As DotRas.StateChangedEventArgs)
         Dim tx = "和服务器沟通中 Connecting ..."
-        If Not e.State.ToString.IndexOf("connectDevi") = -1 Then
+        If Not e.State.ToString.IndexOf("ConnectDevice") = -1 Then
             tx = " 连接服务器 Connecting ...."
         End If
         If Not e.State.ToString.IndexOf("Authenticate") = -1 Then

@@ -1,0 +1,2 @@
+@echo off
+rem route add NETWORK mask NETMASK GATEWAY

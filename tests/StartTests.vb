@@ -20,6 +20,7 @@ Public Class StartTests
             Assert.False(form.serverList.Columns(0).Visible)
             Assert.Equal("127.0.0.3", rows.Single(Function(r) r.Selected).Cells(0).Value)
             Assert.StartsWith("欢迎使用", form.noteapp.Text)
+            Assert.True(form.serverinfo.Enabled)
             Assert.Contains("127.0.0.4", Read("win.dll"))
         End Using
     End Sub

@@ -25,7 +25,7 @@ Public Module Program
         Return If(values Is Nothing, Nothing, values.Last())
     End Function
 
-    Public Function Answer(data As XDocument, request As HttpListenerRequest, ByRef status As Integer) As String
+    Private Function Answer(data As XDocument, request As HttpListenerRequest, ByRef status As Integer) As String
         Const Head = "<?xml version='1.0' encoding='utf-8'?>"
         Dim action = Parameter(request, "action")
         If (request.Url.AbsolutePath = "/api.php" AndAlso Parameter(request, "serverlist") = "1") OrElse

@@ -34,11 +34,8 @@ Public Class RasHandle
 End Class
 
 Public Class RasDevice
-    Public Property Name As String
-    Public Property DeviceType As RasDeviceType
-
     Public Shared Function Create(name As String, deviceType As RasDeviceType) As RasDevice
-        Return New RasDevice With {.Name = name, .DeviceType = deviceType}
+        Return New RasDevice
     End Function
 End Class
 
@@ -52,12 +49,11 @@ Public Class RasEntry
     Public Property Name As String
     Public Property PhoneNumber As String
     Public Property VpnStrategy As RasVpnStrategy
-    Public Property Device As RasDevice
     Public ReadOnly Property Options As New RasEntryOptions
     Public Property PreSharedKey As String
 
     Public Shared Function CreateVpnEntry(name As String, phoneNumber As String, strategy As RasVpnStrategy, device As RasDevice) As RasEntry
-        Return New RasEntry With {.Name = name, .PhoneNumber = phoneNumber, .VpnStrategy = strategy, .Device = device}
+        Return New RasEntry With {.Name = name, .PhoneNumber = phoneNumber, .VpnStrategy = strategy}
     End Function
 
     Public Function UpdateCredentials(key As RasPreSharedKey, value As String) As Boolean
@@ -148,19 +144,15 @@ Public Class DialCompletedEventArgs
     End Sub
 End Class
 
+' Options that only RAS itself acts on.
 Public Class RasEapOptions
-    Public ReadOnly Property Flags As Boolean()
-
     Public Sub New(ParamArray flags As Boolean())
-        Me.Flags = flags
     End Sub
 End Class
 
+' Options that only RAS itself acts on.
 Public Class RasDialOptions
-    Public ReadOnly Property Flags As Boolean()
-
     Public Sub New(ParamArray flags As Boolean())
-        Me.Flags = flags
     End Sub
 End Class
 

@@ -22,6 +22,10 @@ Public Module Program
             Dim field = GetType(initForm).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
             field.SetValue(form, field.GetValue(form).ToString().Replace(Application.StartupPath, Folder))
         Next
+        ' Under Mono, InvokeRequired reads False for a moment while Show creates the window after Load has
+        ' started the list download. The program's first download outlasts that; the stand-in here answers
+        ' sooner, so the window is created before Show.
+        form.Handle.ToString()
         form.Show()
         WaitFor(Function() form.serverList.DataSource IsNot Nothing)
         Return form

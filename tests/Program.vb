@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' Opens initForm as the program does, with its files in the test folder and the stand-in service running.
 Public Module Program
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
@@ -7,7 +5,7 @@ Public Module Program
 
     Public Function OpenForm(Optional config As String = Nothing, Optional cache As String = Nothing) As initForm
         If server Is Nothing Then
-            server = New Thread(Sub() ApiServer.Program.Main(New String() {})) With {.IsBackground = True}
+            server = New Thread(Sub() ApiServer.Program.Main()) With {.IsBackground = True}
             server.Start()
             WaitFor(Function() Listening())
         End If

@@ -34,7 +34,7 @@ Public Class ToolsTests
             form.WindowState = FormWindowState.Minimized
             Assert.True(WaitFor(Function() Not form.ShowInTaskbar, 3))
             Assert.True(form.NotifyIcon1.Visible)
-            GetType(NotifyIcon).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.NotifyIcon1, {EventArgs.Empty})
+            GetType(NotifyIcon).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.NotifyIcon1, {EventArgs.Empty})
             Assert.Equal(FormWindowState.Normal, form.WindowState)
             Assert.True(form.ShowInTaskbar)
             Assert.False(form.NotifyIcon1.Visible)

@@ -1,9 +1,8 @@
 ' Stand-in for the provider's server-list and account service, which can't be had here.
-' It listens on http://127.0.0.1:8888/ and builds every answer from data.xml (beside the exe, or the
-' path given as the first argument) and the request.
+' It listens on http://127.0.0.1:8888/ and builds every answer from data.xml beside the exe and the request.
 Public Module Program
-    Public Sub Main(args As String())
-        Dim dataFile = If(args.Length > 0, args(0), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.xml"))
+    Public Sub Main()
+        Dim dataFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.xml")
         Dim listener As New HttpListener
         listener.Prefixes.Add("http://127.0.0.1:8888/")
         listener.Start()

@@ -36,7 +36,7 @@ Public Class initForm
             配置内容 = My.Computer.FileSystem.ReadAllText(configfile)
             Dim configArry As Array = 配置内容.Split("|")
             username.Text = configArry(0)
-            password.Text = configArry(1)
+            password.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(configArry(1)), Nothing, DataProtectionScope.CurrentUser))
             If configArry.Length > 3 Then
                 remember.Checked = True
             End If
@@ -45,10 +45,10 @@ Public Class initForm
             Else
                 modeL2TP.Checked = True
             End If
-            getVPNConnectStatus()
-            Me.Text = proname
         Catch
         End Try
+        getVPNConnectStatus()
+        Me.Text = proname
         loginGRP.Enabled = False
 
     End Sub
@@ -68,6 +68,7 @@ Public Class initForm
 
                 apiurl = ConfigurationManager.AppSettings("listserver")
                 Dim ic = New Icon("favicon.ico")
+                NotifyIcon1.Icon.Dispose()
                 NotifyIcon1.Icon = ic
                 If bwdetail.Text = "N/A" Then
                     If loadvpninfoaccount < 3 Then
@@ -145,13 +146,16 @@ Public Class initForm
             Try
                 Dal.Credentials = New NetworkCredential(iuser, ipass)
 
+                RemoveHandler Dal.StateChanged, AddressOf Dal_StateChanged
                 AddHandler Dal.StateChanged, AddressOf Dal_StateChanged
+                RemoveHandler Dal.DialCompleted, AddressOf Dal_DialCompleted
                 AddHandler Dal.DialCompleted, AddressOf Dal_DialCompleted
                 isconncting = True
                 Dal.DialAsync()
                 TSS.Text = " 正在连接 Connecting... "
                 DstButton.Enabled = True
             Catch ex As Exception
+                isconncting = False
                 MsgBox("eee")
                 TSS.Text = ex.ToString
             End Try
@@ -191,7 +195,7 @@ Public Class initForm
                             notestr = inputReader.ReadElementContentAsString()
                             noteapp.Text = notestr
                             Dim percent = CInt(useBW * 100 / (totolbw))
-                            bwusedbar.Value = percent
+                            bwusedbar.Value = Math.Min(percent, bwusedbar.Maximum)
                             bwtxt.Text = percent.ToString + "%"
                             expLB.Text = expire
 
@@ -210,8 +214,9 @@ Public Class initForm
     End Sub
     Public Delegate Sub invokepingtest()
     Public Sub updateVPNThread()
-        If apiVPNURL.IndexOf(username.Text) = -1 Then
-            apiVPNURL = apiVPNURL + "&user=" + username.Text + "&pass=" + password.Text
+        Dim login = "&user=" + Uri.EscapeDataString(username.Text) + "&pass=" + Uri.EscapeDataString(password.Text)
+        If apiVPNURL.IndexOf(login) = -1 Then
+            apiVPNURL = ConfigurationManager.AppSettings("apiVPNURL") + login
         End If
         If gobalxmlstring.IndexOf(username.Text) = -1 And gobalxmlstring.IndexOf(password.Text) = -1 Then
             gobalxmlstring = loadurl2(apiVPNURL, False)
@@ -225,6 +230,7 @@ Public Class initForm
     End Sub
     Public Sub pingtest()
         Dim threadChild As New Threading.Thread(AddressOf pingtestperfom)
+        threadChild.IsBackground = True
         threadChild.Start()
     End Sub
 
@@ -245,7 +251,8 @@ Public Class initForm
                     i = i + 10
                 End If
 
-                rows.Cells(4).Value = i & "ms"
+                Dim latency = If(rpy.Status = IPStatus.Success, i & "ms", "超时 timeout")
+                Me.Invoke(New invokepingtest(Sub() rows.Cells(4).Value = latency))
             End If
         Next
     End Sub
@@ -258,6 +265,7 @@ Public Class initForm
             Dim _resp As WebResponse = _webExp.GetResponse()
             Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
             xmlnote = _sread.ReadToEnd.ToString()
+            _resp.Close()
         Catch
 
         End Try
@@ -278,6 +286,7 @@ Public Class initForm
                 Dim _resp As WebResponse = _webExp.GetResponse()
                 Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
                 webstring = _sread.ReadToEnd.ToString()
+                _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
                         Dim basefiel As New System.IO.StreamWriter(servserlistfile)
@@ -304,6 +313,7 @@ Public Class initForm
                 Dim _resp As WebResponse = _webExp.GetResponse()
                 Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
                 webstring = _sread.ReadToEnd.ToString()
+                _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
                         Dim basefiel As New System.IO.StreamWriter(servserlistfile)
@@ -351,7 +361,7 @@ Public Class initForm
                 serverList.Columns(4).Width = 80
 
                 Dim loadi = 0
-                Dim splitarry As Array = "||||||||||||".Split()
+                Dim splitarry As Array = "||||||||||||".Split("|")
                 Try
                     Dim 配置内容 As String
                     配置内容 = My.Computer.FileSystem.ReadAllText(configfile)
@@ -423,7 +433,7 @@ Public Class initForm
             i = i + 1
         Next
 
-        Dim conf = userText & "|" & passText & "|" & server & "|" & protypeS
+        Dim conf = userText & "|" & Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(passText), Nothing, DataProtectionScope.CurrentUser)) & "|" & server & "|" & protypeS
         Try
             Dim basefiel As New System.IO.StreamWriter(configfile)
             If remember.Checked Then
@@ -582,6 +592,7 @@ Public Class initForm
             If rasConn.EntryName = VpnName Then
                 DstButton.Enabled = False
                 loginGRP.Enabled = True
+                RemoveHandler Dal.StateChanged, AddressOf Dal_StateChanged
                 AddHandler Dal.StateChanged, AddressOf Dal_StateChanged
                 Dal.EntryName = VpnName
                 If Dal.IsBusy Then

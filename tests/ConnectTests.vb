@@ -10,7 +10,9 @@ Public Class ConnectTests
             Assert.True(WaitFor(Function() form.TSS.Text = " 已经连接 connected"))
             Assert.Contains(" 连接服务器 Connecting ....", states)
             Assert.Contains(" 验证用户密码 Authenticating ....", states)
-            Assert.Equal("alice|alice123|127.0.0.3|l2tp", Read("c.cfg"))
+            Dim saved = Read("c.cfg").Split("|"c)
+            Assert.Equal({"alice", "127.0.0.3", "l2tp"}, {saved(0), saved(2), saved(3)})
+            Assert.DoesNotContain("alice123", saved(1))
             Dim book As New DotRas.RasPhoneBook
             book.Open()
             Dim entry = book.Entries("fenvivel_speedy")
@@ -22,7 +24,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub PptpWithoutRememberSavesAnEmptyConfig()
-        Using form = OpenForm("bobby|bobby456|127.0.0.2|pptp")
+        Using form = OpenForm(SavedLogin("bobby", "bobby456", "127.0.0.2", "pptp"))
             form.remember.Checked = False
             Connect(form, "bobby", "bobby456", 0)
             Assert.True(WaitFor(Function() form.TSS.Text = " 已经连接 connected"))

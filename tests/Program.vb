@@ -43,6 +43,12 @@ Public Module Program
         If text Is Nothing Then File.Delete(Path.Combine(Folder, name)) Else File.WriteAllText(Path.Combine(Folder, name), text)
     End Sub
 
+    ' c.cfg as the program writes it when 记住密码 Remember is ticked, the password protected for this user.
+    Public Function SavedLogin(user As String, pass As String, server As String, mode As String) As String
+        Dim protectedPass = Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(pass), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser)
+        Return user & "|" & Convert.ToBase64String(protectedPass) & "|" & server & "|" & mode
+    End Function
+
     Public Function Read(name As String) As String
         Return File.ReadAllText(Path.Combine(Folder, name))
     End Function

@@ -3,18 +3,22 @@
 Public Class StartTests
     <Fact>
     Public Sub StartRestoresTheSavedLogin()
-        Using form = OpenForm("alice|alice123|127.0.0.3|pptp")
+        Using form = OpenForm(SavedLogin("alice", "alice123", "127.0.0.3", "pptp"))
             Assert.Equal("alice", form.username.Text)
             Assert.Equal("alice123", form.password.Text)
             Assert.True(form.remember.Checked)
             Assert.True(form.modePPTP.Checked)
             Assert.Equal("KW加速器 Fenvivel Connector", form.Text)
         End Using
+        Using form = OpenForm()
+            Assert.Equal("", form.password.Text)
+            Assert.Equal("KW加速器 Fenvivel Connector", form.Text)
+        End Using
     End Sub
 
     <Fact>
     Public Sub FirstStartShowsTheServiceListWithTheNoticeMovedOutAndTheSavedServerSelected()
-        Using form = OpenForm("alice|alice123|127.0.0.3|l2tp")
+        Using form = OpenForm(SavedLogin("alice", "alice123", "127.0.0.3", "l2tp"))
             Dim rows = form.serverList.Rows.Cast(Of DataGridViewRow)
             Assert.Equal({"101", "102", "103"}, rows.Select(Function(r) r.Cells(1).Value.ToString()))
             Assert.False(form.serverList.Columns(0).Visible)

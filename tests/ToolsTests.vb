@@ -1,11 +1,17 @@
 Public Class ToolsTests
     <Fact>
-    Public Sub ServerTestFillsTheLatencyOfEachServer()
-        Using form = OpenForm()
+    Public Sub ServerTestFillsTheLatencyOfEachServerOnTheFormsThread()
+        ' 240.0.0.1 is a reserved address that no host answers.
+        Dim cached = "<?xml version='1.0' encoding='utf-8'?><response><server><ip>127.0.0.2</ip><ID>101</ID><线路>One</线路><支持协议></支持协议><延迟>30ms</延迟></server>" &
+                     "<server><ip>240.0.0.1</ip><ID>102</ID><线路>Silent</线路><支持协议></支持协议><延迟>45ms</延迟></server></response>"
+        Using form = OpenForm(Nothing, cached)
             Dim latencies = Function() form.serverList.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(4).Value.ToString())
-            Assert.Equal({"30ms", "45ms", "60ms"}, latencies())
+            Assert.Equal({"30ms", "45ms"}, latencies())
+            Dim threads As New List(Of Integer)
+            AddHandler form.serverList.CellValueChanged, Sub() threads.Add(Thread.CurrentThread.ManagedThreadId)
             form.SpeedTestToolStripMenuItem.PerformClick()
-            Assert.True(WaitFor(Function() latencies().All(Function(l) l = "0ms")))
+            Assert.True(WaitFor(Function() latencies().SequenceEqual({"0ms", "超时 timeout"})))
+            Assert.Equal({Thread.CurrentThread.ManagedThreadId, Thread.CurrentThread.ManagedThreadId}, threads)
         End Using
     End Sub
 

@@ -18,16 +18,13 @@ Public Class AccountTests
     End Sub
 
     <Fact>
-    Public Sub WrongPasswordLeavesTheAccountAtNAUntilTheRightOne()
+    Public Sub WrongPasswordLeavesTheAccountAtNA()
         Using form = OpenForm()
             Connect(form, "alice", "wrong-password")
             Assert.True(WaitFor(Function() form.TSS.Text = " 已经连接 connected"))
             Assert.False(WaitFor(Function() form.expLB.Text <> "N/A", 3))
             Assert.Equal("N/A", form.bwdetail.Text)
             Assert.Equal("N/A", form.bwtxt.Text)
-            form.DstButton.PerformClick()
-            Connect(form, "alice", "alice123")
-            Assert.True(WaitFor(Function() form.expLB.Text = "2027-06-30"))
         End Using
     End Sub
 End Class

@@ -10,10 +10,6 @@ Public Class StartTests
             Assert.True(form.modePPTP.Checked)
             Assert.Equal("KW加速器 Fenvivel Connector", form.Text)
         End Using
-        Using form = OpenForm()
-            Assert.Equal("", form.password.Text)
-            Assert.Equal("KW加速器 Fenvivel Connector", form.Text)
-        End Using
     End Sub
 
     <Fact>

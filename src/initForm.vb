@@ -15,14 +15,14 @@ Public Class initForm
     Dim proname As String = "KW加速器 Fenvivel Connector"
     Dim mylang As Integer = 0
     Dim configfile As String = Application.StartupPath + "\c.cfg"
-    Dim servserlistfile As String = Application.StartupPath + "\win.dll"
+    Dim serverlistfile As String = Application.StartupPath + "\win.dll"
     Dim vpnuproute As String = Application.StartupPath + "\vpnup.bat"
     Dim apiurl As String = ConfigurationManager.AppSettings("apiurl")
     Dim apiVPNURL As String = ConfigurationManager.AppSettings("apiVPNURL")
     Dim apixmlfile As String = Application.StartupPath + "\meldanor.dll"
     Dim VpnName As String = "fenvivel_speedy"
-    Dim isconncting = False
-    Dim gobalxmlstring As String = ""
+    Dim isconnecting = False
+    Dim globalxmlstring As String = ""
     Private connectionHandle As RasHandle
 
     Private Sub initForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -34,13 +34,13 @@ Public Class initForm
         Dim 配置内容 As String
         Try
             配置内容 = My.Computer.FileSystem.ReadAllText(configfile)
-            Dim configArry As Array = 配置内容.Split("|")
-            username.Text = configArry(0)
-            password.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(configArry(1)), Nothing, DataProtectionScope.CurrentUser))
-            If configArry.Length > 3 Then
+            Dim configArray As Array = 配置内容.Split("|")
+            username.Text = configArray(0)
+            password.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(configArray(1)), Nothing, DataProtectionScope.CurrentUser))
+            If configArray.Length > 3 Then
                 remember.Checked = True
             End If
-            If configArry(3) = "pptp" Then
+            If configArray(3) = "pptp" Then
                 modePPTP.Checked = True
             Else
                 modeL2TP.Checked = True
@@ -84,7 +84,7 @@ Public Class initForm
             DstButton.Enabled = True
 
         Else
-            If isconncting = False Then
+            If isconnecting = False Then
                 DstButton.Enabled = False
                 loginGRP.Enabled = True
                 TSS.Text = "连接已经断开 Disconnected "
@@ -93,7 +93,7 @@ Public Class initForm
         End If
 
     End Sub
-    Public Sub conncetVPN(VpnName As String, Destination As String, itype As String, iuser As String, ipass As String)
+    Public Sub connectVPN(VpnName As String, Destination As String, itype As String, iuser As String, ipass As String)
         Dim L2TP_PSK As String = "YOUR_L2TP_PSK"
         Dim iserror = 0
         Try
@@ -150,12 +150,12 @@ Public Class initForm
                 AddHandler Dal.StateChanged, AddressOf Dal_StateChanged
                 RemoveHandler Dal.DialCompleted, AddressOf Dal_DialCompleted
                 AddHandler Dal.DialCompleted, AddressOf Dal_DialCompleted
-                isconncting = True
+                isconnecting = True
                 Dal.DialAsync()
                 TSS.Text = " 正在连接 Connecting... "
                 DstButton.Enabled = True
             Catch ex As Exception
-                isconncting = False
+                isconnecting = False
                 MsgBox("eee")
                 TSS.Text = ex.ToString
             End Try
@@ -184,22 +184,22 @@ Public Class initForm
                     If xmlString.Length > 100 Then
 
                         Using inputReader As XmlReader = XmlReader.Create(New StringReader(xmlString))
-                            Dim expire As String, totolbw As Double, useBW As Double, notestr As String
+                            Dim expire As String, totalbw As Double, useBW As Double, notestr As String
                             inputReader.ReadToFollowing("expire")
                             expire = inputReader.ReadElementContentAsString()
                             inputReader.ReadToFollowing("xferlimit")
-                            totolbw = inputReader.ReadElementContentAsDouble()
+                            totalbw = inputReader.ReadElementContentAsDouble()
                             inputReader.ReadToFollowing("xferused")
                             useBW = inputReader.ReadElementContentAsDouble()
                             inputReader.ReadToFollowing("appnote")
                             notestr = inputReader.ReadElementContentAsString()
                             noteapp.Text = notestr
-                            Dim percent = CInt(useBW * 100 / (totolbw))
+                            Dim percent = CInt(useBW * 100 / (totalbw))
                             bwusedbar.Value = Math.Min(percent, bwusedbar.Maximum)
                             bwtxt.Text = percent.ToString + "%"
                             expLB.Text = expire
 
-                            bwdetail.Text = Format((useBW / 1024 / 1024 / 1000), "0.00").ToString & "/" & Convert.ToInt32(totolbw / 1024 / 1024 / 1000).ToString & "G"
+                            bwdetail.Text = Format((useBW / 1024 / 1024 / 1000), "0.00").ToString & "/" & Convert.ToInt32(totalbw / 1024 / 1024 / 1000).ToString & "G"
                         End Using
                     End If
 
@@ -218,18 +218,18 @@ Public Class initForm
         If apiVPNURL.IndexOf(login) = -1 Then
             apiVPNURL = ConfigurationManager.AppSettings("apiVPNURL") + login
         End If
-        If gobalxmlstring.IndexOf(username.Text) = -1 And gobalxmlstring.IndexOf(password.Text) = -1 Then
-            gobalxmlstring = loadurl2(apiVPNURL, False)
+        If globalxmlstring.IndexOf(username.Text) = -1 And globalxmlstring.IndexOf(password.Text) = -1 Then
+            globalxmlstring = loadurl2(apiVPNURL, False)
         End If
         loadvpninfoaccount = loadvpninfoaccount + 1
-        updateVPNInfo(gobalxmlstring)
+        updateVPNInfo(globalxmlstring)
     End Sub
-    Public Sub pingtestperfom()
+    Public Sub pingtestperform()
         pingtestsub()
 
     End Sub
     Public Sub pingtest()
-        Dim threadChild As New Threading.Thread(AddressOf pingtestperfom)
+        Dim threadChild As New Threading.Thread(AddressOf pingtestperform)
         threadChild.IsBackground = True
         threadChild.Start()
     End Sub
@@ -277,7 +277,7 @@ Public Class initForm
         Dim iswrite = 0
         Dim xmlnote
         Try
-            xmlnote = My.Computer.FileSystem.ReadAllText(servserlistfile)
+            xmlnote = My.Computer.FileSystem.ReadAllText(serverlistfile)
         Catch
             xmlnote = "<?xml  version='1.0' encoding='utf-8'?><response><server> <ip>127.0.0.1</ip> <ID>...</ID><线路>Loading...</线路><支持协议></支持协议> <延迟></延迟> </server></response>"
             Try
@@ -289,7 +289,7 @@ Public Class initForm
                 _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
-                        Dim basefiel As New System.IO.StreamWriter(servserlistfile)
+                        Dim basefiel As New System.IO.StreamWriter(serverlistfile)
                         basefiel.Write(webstring)
                         basefiel.Flush()
                         basefiel.Close()
@@ -316,7 +316,7 @@ Public Class initForm
                 _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
-                        Dim basefiel As New System.IO.StreamWriter(servserlistfile)
+                        Dim basefiel As New System.IO.StreamWriter(serverlistfile)
                         basefiel.Write(webstring)
                         basefiel.Flush()
                         basefiel.Close()
@@ -361,11 +361,11 @@ Public Class initForm
                 serverList.Columns(4).Width = 80
 
                 Dim loadi = 0
-                Dim splitarry As Array = "||||||||||||".Split("|")
+                Dim splitarray As Array = "||||||||||||".Split("|")
                 Try
                     Dim 配置内容 As String
                     配置内容 = My.Computer.FileSystem.ReadAllText(configfile)
-                    splitarry = 配置内容.Split("|")
+                    splitarray = 配置内容.Split("|")
                 Catch
                 End Try
 
@@ -373,7 +373,7 @@ Public Class initForm
                 For Each row As DataGridViewRow In serverList.Rows
 
                     If Not row.IsNewRow Then
-                        If (row.Cells(0).Value.ToString).Equals(splitarry(2)) Then
+                        If (row.Cells(0).Value.ToString).Equals(splitarray(2)) Then
                             row.Selected = True
                             serverList.FirstDisplayedScrollingRowIndex = loadi
                             serverList.Update()
@@ -451,9 +451,9 @@ Public Class initForm
 
 
             If protypeS = "l2tp" Then
-                conncetVPN("fenvivel_speedy", server, "l2tp", userText, passText)
+                connectVPN("fenvivel_speedy", server, "l2tp", userText, passText)
             Else
-                conncetVPN("fenvivel_speedy", server, "pptp", userText, passText)
+                connectVPN("fenvivel_speedy", server, "pptp", userText, passText)
             End If
 
             Dim threadChild As New Threading.Thread(AddressOf updateVPNThread)
@@ -499,13 +499,13 @@ Public Class initForm
             If TSS.Text.IndexOf("....") < 1 Then
                 TSS.Text = " 已经连接 connected"
             End If
-            isconncting = False
+            isconnecting = False
         End If
 
         If Not e.Connected Then
             DstButton.Enabled = False
             loginGRP.Enabled = True
-            isconncting = False
+            isconnecting = False
         End If
     End Sub
     Dim timerCounter As Integer = 0

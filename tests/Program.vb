@@ -16,7 +16,7 @@ Public Module Program
         Save("win.dll", cache)
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         Dim form As New initForm
-        For Each name In {"configfile", "servserlistfile", "vpnuproute"}
+        For Each name In {"configfile", "serverlistfile", "vpnuproute"}
             Dim field = GetType(initForm).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
             field.SetValue(form, field.GetValue(form).ToString().Replace(Application.StartupPath, Folder))
         Next

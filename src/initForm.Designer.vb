@@ -56,7 +56,7 @@ Partial Class initForm
         Me.SpeedTestToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ReloadServerlistToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddCustomeRouteTablesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.DstButton = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DisconnectButton = New System.Windows.Forms.ToolStripMenuItem()
         Me.Version11ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.loginGRP.SuspendLayout()
         CType(Me.serverList, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -332,7 +332,7 @@ Partial Class initForm
         '
         Me.MenuStrip1.BackColor = System.Drawing.Color.LightSteelBlue
         Me.MenuStrip1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.工具ToolStripMenuItem, Me.DstButton, Me.Version11ToolStripMenuItem1})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.工具ToolStripMenuItem, Me.DisconnectButton, Me.Version11ToolStripMenuItem1})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(583, 40)
@@ -364,17 +364,17 @@ Partial Class initForm
         Me.AddCustomeRouteTablesToolStripMenuItem.Size = New System.Drawing.Size(544, 36)
         Me.AddCustomeRouteTablesToolStripMenuItem.Text = "添加路由表(Add Custome route tables)"
         '
-        'DstButton
+        'DisconnectButton
         '
-        Me.DstButton.BackColor = System.Drawing.Color.LightSteelBlue
-        Me.DstButton.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
-        Me.DstButton.Checked = true
-        Me.DstButton.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.DstButton.Font = New System.Drawing.Font("微软雅黑", 9!, System.Drawing.FontStyle.Bold)
-        Me.DstButton.ForeColor = System.Drawing.Color.Black
-        Me.DstButton.Name = "DstButton"
-        Me.DstButton.Size = New System.Drawing.Size(286, 36)
-        Me.DstButton.Text = "断开VPN( Disconnect)"
+        Me.DisconnectButton.BackColor = System.Drawing.Color.LightSteelBlue
+        Me.DisconnectButton.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
+        Me.DisconnectButton.Checked = true
+        Me.DisconnectButton.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.DisconnectButton.Font = New System.Drawing.Font("微软雅黑", 9!, System.Drawing.FontStyle.Bold)
+        Me.DisconnectButton.ForeColor = System.Drawing.Color.Black
+        Me.DisconnectButton.Name = "DisconnectButton"
+        Me.DisconnectButton.Size = New System.Drawing.Size(286, 36)
+        Me.DisconnectButton.Text = "断开VPN( Disconnect)"
         '
         'Version11ToolStripMenuItem1
         '
@@ -447,7 +447,7 @@ End Sub
     Friend WithEvents SpeedTestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ReloadServerlistToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddCustomeRouteTablesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DstButton As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DisconnectButton As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents Version11ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
 

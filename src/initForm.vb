@@ -64,7 +64,7 @@ Public Class initForm
                     TSS.Text = "Connected   in:" & rasConn.GetConnectionStatistics().BytesReceived & " Out:" & rasConn.GetConnectionStatistics().BytesTransmitted
                 End If
 
-                DstButton.Enabled = True
+                DisconnectButton.Enabled = True
 
                 apiurl = ConfigurationManager.AppSettings("listserver")
                 Dim ic = New Icon("favicon.ico")
@@ -81,11 +81,11 @@ Public Class initForm
 
         Next
         If isConn Then
-            DstButton.Enabled = True
+            DisconnectButton.Enabled = True
 
         Else
             If isconnecting = False Then
-                DstButton.Enabled = False
+                DisconnectButton.Enabled = False
                 loginGRP.Enabled = True
                 TSS.Text = "连接已经断开 Disconnected "
             End If
@@ -153,7 +153,7 @@ Public Class initForm
                 isconnecting = True
                 Dal.DialAsync()
                 TSS.Text = " 正在连接 Connecting... "
-                DstButton.Enabled = True
+                DisconnectButton.Enabled = True
             Catch ex As Exception
                 isconnecting = False
                 MsgBox("eee")
@@ -503,7 +503,7 @@ Public Class initForm
         End If
 
         If Not e.Connected Then
-            DstButton.Enabled = False
+            DisconnectButton.Enabled = False
             loginGRP.Enabled = True
             isconnecting = False
         End If
@@ -542,7 +542,7 @@ Public Class initForm
         End If
     End Sub
 
-    Private Sub NotifyIcon1_MouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
+    Private Sub NotifyIcon1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
         Me.ShowInTaskbar = True
 
         Me.NotifyIcon1.Visible = False
@@ -587,10 +587,10 @@ Public Class initForm
 
     End Sub
 
-    Private Sub DstButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DstButton.Click
+    Private Sub DisconnectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectButton.Click
         For Each rasConn As RasConnection In RasConnection.GetActiveConnections
             If rasConn.EntryName = VpnName Then
-                DstButton.Enabled = False
+                DisconnectButton.Enabled = False
                 loginGRP.Enabled = True
                 RemoveHandler Dal.StateChanged, AddressOf Dal_StateChanged
                 AddHandler Dal.StateChanged, AddressOf Dal_StateChanged

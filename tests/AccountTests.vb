@@ -9,7 +9,7 @@ Public Class AccountTests
             Assert.Equal("30.72/102G", form.bwdetail.Text)
             Assert.StartsWith("账户正常", form.noteapp.Text)
             WaitFor(Function() form.TSS.Text = " 已经连接 connected")
-            form.DstButton.PerformClick()
+            form.DisconnectButton.PerformClick()
             Connect(form, "bobby", "bobby456")
             Assert.True(WaitFor(Function() form.expLB.Text = "2027-01-15"))
             Assert.Equal("80%", form.bwtxt.Text)

@@ -12,20 +12,20 @@ Public Class StatusTests
             Call New Net.WebClient().DownloadString("http://127.0.0.1:8888/api.php?serverlist=1")
             form.getVPNConnectStatus()
             Assert.Matches("^Connected   in:\d+ Out:\d+$", form.TSS.Text)
-            Assert.True(form.DstButton.Enabled)
+            Assert.True(form.DisconnectButton.Enabled)
             Assert.False(form.loginGRP.Enabled)
             DotRas.RasConnection.GetActiveConnections().Single().HangUp()
             form.getVPNConnectStatus()
             Assert.Equal("连接已经断开 Disconnected ", form.TSS.Text)
             Assert.True(form.loginGRP.Enabled)
-            Assert.False(form.DstButton.Enabled)
+            Assert.False(form.DisconnectButton.Enabled)
         End Using
     End Sub
 
     <Fact>
     Public Sub DisconnectHangsUp()
         Using form = Connected()
-            form.DstButton.PerformClick()
+            form.DisconnectButton.PerformClick()
             Assert.Equal("就绪 Ready", form.TSS.Text)
             Assert.Empty(DotRas.RasConnection.GetActiveConnections())
             Assert.True(form.loginGRP.Enabled)
@@ -37,7 +37,7 @@ Public Class StatusTests
         Using form = OpenForm()
             Connect(form, "alice", "alice123")
             Assert.True(form.Dal.IsBusy)
-            form.DstButton.PerformClick()
+            form.DisconnectButton.PerformClick()
             Assert.Equal("就绪 Ready", form.TSS.Text)
             Assert.False(form.Dal.IsBusy)
             Assert.False(WaitFor(Function() form.TSS.Text = " 已经连接 connected", 3))

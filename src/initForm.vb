@@ -451,9 +451,9 @@ Public Class initForm
 
 
             If protypeS = "l2tp" Then
-                connectVPN("fenvivel_speedy", server, "l2tp", userText, passText)
+                connectVPN(VpnName, server, "l2tp", userText, passText)
             Else
-                connectVPN("fenvivel_speedy", server, "pptp", userText, passText)
+                connectVPN(VpnName, server, "pptp", userText, passText)
             End If
 
             Dim threadChild As New Threading.Thread(AddressOf updateVPNThread)

@@ -103,7 +103,6 @@ Public Class initForm
 
             vpn1.Open()
 
-            Dim i = 0
             If vpn1.Entries.Contains(VpnName) Then
 
                 Try
@@ -175,8 +174,7 @@ Public Class initForm
 
             If Me.InvokeRequired Then
 
-                Dim invokefun = New invokeupdateVPNInfo(AddressOf updateVPNInfo)
-                Me.Invoke(invokefun, New Object() {xmlString})
+                Me.Invoke(New invokeupdateVPNInfo(AddressOf updateVPNInfo), New Object() {xmlString})
 
 
             Else
@@ -194,12 +192,12 @@ Public Class initForm
                             inputReader.ReadToFollowing("appnote")
                             notestr = inputReader.ReadElementContentAsString()
                             noteapp.Text = notestr
-                            Dim percent = CInt(useBW * 100 / (totalbw))
+                            Dim percent = CInt(useBW * 100 / totalbw)
                             bwusedbar.Value = Math.Min(percent, bwusedbar.Maximum)
                             bwtxt.Text = percent.ToString + "%"
                             expLB.Text = expire
 
-                            bwdetail.Text = Format((useBW / 1024 / 1024 / 1000), "0.00").ToString & "/" & Convert.ToInt32(totalbw / 1024 / 1024 / 1000).ToString & "G"
+                            bwdetail.Text = Format(useBW / 1024 / 1024 / 1000, "0.00") & "/" & Convert.ToInt32(totalbw / 1024 / 1024 / 1000) & "G"
                         End Using
                     End If
 
@@ -264,7 +262,7 @@ Public Class initForm
             _webExp.Timeout = 10000
             Dim _resp As WebResponse = _webExp.GetResponse()
             Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
-            xmlnote = _sread.ReadToEnd.ToString()
+            xmlnote = _sread.ReadToEnd()
             _resp.Close()
         Catch
 
@@ -285,7 +283,7 @@ Public Class initForm
                 _webExp.Timeout = 10000
                 Dim _resp As WebResponse = _webExp.GetResponse()
                 Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
-                webstring = _sread.ReadToEnd.ToString()
+                webstring = _sread.ReadToEnd()
                 _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
@@ -312,7 +310,7 @@ Public Class initForm
                 _webExp.Timeout = 10000
                 Dim _resp As WebResponse = _webExp.GetResponse()
                 Dim _sread As StreamReader = New StreamReader(_resp.GetResponseStream())
-                webstring = _sread.ReadToEnd.ToString()
+                webstring = _sread.ReadToEnd()
                 _resp.Close()
                 If webstring.Length > 200 And webstring.IndexOf("xferlimit") = -1 Then
                     Try
@@ -333,19 +331,15 @@ Public Class initForm
         loadurl = xmlnote
     End Function
     Public Sub loadServerList()
-        Dim loadtest = loadurl(apiurl, True)
-
-        loadServerListsub(loadtest)
+        loadServerListsub(loadurl(apiurl, True))
 
     End Sub
     Private Delegate Sub DelbindServerList(ByVal xml As String)
     Public Sub loadServerListsub(ByVal xml As String)
-        Dim j = 0
         Dim ds As New DataSet
         If Me.InvokeRequired Then
 
-            Dim invokefun = New DelbindServerList(AddressOf loadServerListsub)
-            Me.Invoke(invokefun, New Object() {xml})
+            Me.Invoke(New DelbindServerList(AddressOf loadServerListsub), New Object() {xml})
         Else
 
             serverinfo.Enabled = False
@@ -385,7 +379,6 @@ Public Class initForm
                 Next
             Catch
             End Try
-            Dim incrI = 0
             For Each row As DataGridViewRow In serverList.Rows.Cast(Of DataGridViewRow).ToArray()
                 If Not row.IsNewRow Then
 
@@ -395,7 +388,6 @@ Public Class initForm
 
                     End If
                 End If
-                incrI = incrI + 1
             Next
             serverinfo.Enabled = True
         End If
@@ -557,7 +549,7 @@ Public Class initForm
 
         Catch ex As Exception
 
-            MessageBox.Show(ex.Message.ToString())
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
